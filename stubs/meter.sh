@@ -3,7 +3,7 @@
 # each packet from its arguments and writes ten a second to a pseudo-terminal that socat links
 # under a name that Mono lists as a serial port. A packet is CR, LF, 8 hex digits of resistance in
 # milliohms, a comma, 3 hex digits of temperature in tenths of a degree, and for PIC version 1.3 a
-# comma and the test current code 0-3 (20mA, 2mA, 200uA, 20uA), which steps every 5 seconds.
+# comma and the test current code 0-3 (20mA, 2mA, 200uA, 20uA), which steps every second.
 #   -p PORT       port name (default /dev/ttyUSB0)
 #   -r MILLIOHMS  starting resistance (default 100000)
 #   -l MILLIOHMS  resistance of the layer that each sample adds in parallel, 0 for none (default 10000000)
@@ -18,7 +18,7 @@ if [ "$1" = --packets ]; then
         else r=$r0
         fi
         printf '\r\n%08X,%03X' "$r" "$temp"
-        if [ "$version" = 1.3 ]; then printf ',%d' $((n / 50 % 4)); fi
+        if [ "$version" = 1.3 ]; then printf ',%d' $((n / 10 % 4)); fi
         n=$((n + 1))
         sleep 0.1
     done
