@@ -23,12 +23,16 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub TargetSavedOnCloseComesBackAtTheNextLoad()
+    Public Sub TargetAndChoicesSavedOnCloseComeBackAtTheNextStart()
         Dim objForm = ShowForm()
         objForm.txtTargetOhms.Text = "250"
         objForm.btnTargetOhmsChange.PerformClick()
+        objForm.cbbReloadDisk.Text = "5"
         CloseForm(objForm)
+        Global.SRM.My.MySettings.Default.Reload()
 
-        Assert.Equal("250R", ShowForm().txtTargetOhms.Text)
+        objForm = ShowForm()
+        Assert.Equal("250R", objForm.txtTargetOhms.Text)
+        Assert.Equal("5", objForm.cbbReloadDisk.SelectedItem)
     End Sub
 End Class
