@@ -1,7 +1,7 @@
 Public Class LoggingTests
     Inherits FormTest
 
-    Private ReadOnly m_strFile As String = Path.GetTempFileName()
+    Private ReadOnly m_strFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log.csv")
 
     ''' <summary>Answers the next save dialog with the log file name, as the user would.</summary>
     Private Sub AnswerSaveDialog(objForm As frmUI)
