@@ -38,7 +38,7 @@ Public Class LoggingTests
         objForm.btnStopLogging.PerformClick()
 
         Dim strLines = LogLines(",")
-        Assert.All(strLines, Sub(strFields) Assert.Equal({4, 253}, {strFields.Length, CInt(CDbl(strFields(3)) * 10)}))
+        Assert.All(strLines, Sub(strFields) Assert.Equal({"25.3"}, strFields.Skip(3)))
         Assert.InRange(CDbl(strLines(0)(2)), 1.0, 100.0)
         Dim intGaps = strLines.Skip(1).Select(Function(strFields, intNdx) CInt(strFields(1)) - CInt(strLines(intNdx)(1))).ToArray()
         Assert.Equal("0", strLines(0)(1))
