@@ -44,6 +44,6 @@ Public Class TargetTests
 
         CallPrivate(objForm, "UpdateUIdisplays", Integer.MaxValue, 253, 0, 0)
         Assert.Equal("UNKNOWN", objForm.lblRlayer.Text)
-        Assert.Equal(Color.FromKnownColor(KnownColor.ControlText), objForm.lblTargetOhms.ForeColor)
+        Assert.Equal(SystemColors.ControlText, objForm.lblTargetOhms.ForeColor)
     End Sub
 End Class
