@@ -530,13 +530,12 @@ Public Class frmUI
             If g_intBIO > (c_intRTGbufferLng \ 2) Then
                 ' When more than 16 samples are waiting, the UI update interval steps up one entry
                 ' of {1, 2, 5, 10}, stopping at 10, so fewer Invoke calls hold this thread back.
-                ' This step uses g_intNdiskIndex and g_intNdisk but sets only the graph interval,
-                ' and nothing here steps it back down.
-                g_intNdiskIndex += 1
-                If g_intNdiskIndex >= g_intNdisk.Length Then
-                    g_intNdiskIndex = g_intNdisk.Length - 1
+                ' Nothing here steps it back down; ReloadGraphUI resets it from the graph rate box.
+                g_intNgraphIndex += 1
+                If g_intNgraphIndex >= g_intNgraph.Length Then
+                    g_intNgraphIndex = g_intNgraph.Length - 1
                 End If
-                g_intNreloadGraphUI = g_intNdisk(g_intNdiskIndex)
+                g_intNreloadGraphUI = g_intNgraph(g_intNgraphIndex)
                 g_intNreloadGraph = g_intNreloadGraphUI
             End If
 
