@@ -40,6 +40,10 @@ Public Class frmUI
     ''' open.
     ''' </summary>
     Private g_blnLogDisk As Boolean = False
+    ''' <summary>
+    ''' Held by the monitor thread's disk-write step and by STOP LOGGING while it closes the file.
+    ''' </summary>
+    Private g_objLogLock As New Object
 
     'to turn off time stamp until start log is clicked
     Private g_blnTimeStampRunning_run As Boolean = False
@@ -548,39 +552,41 @@ Public Class frmUI
             If g_intNcounterDisk >= g_intNreloadDisk Then
                 g_intNreloadDisk = g_intNreloadDiskUI
                 g_intNcounterDisk = 0
-                If g_blnLogDisk Then
-                    Select Case g_intPICversionIndex
-                        Case 0 'original version 1.2 single current
-                            ' c_intMaxPos marks a reading with no valid resistance, and the log
-                            ' gets c_intMaxResistance in its place. Each line holds the timestamp,
-                            ' elapsed ms, ohms and degrees, each followed by the chosen separator
-                            ' and a space.
-                            If intR = c_intMaxPos Then
-                                g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & c_intMaxResistance.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString)
-                            Else
-                                ' Temperature is logged as intT / 10, so 253 gives 25.3.
-                                dblR = intR / 1000 'convert milliohms to ohms
-                                g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & dblR.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString)
-                            End If
-                        Case 1 'current version 1.3 with 4 current levels
-                            '-- Column data =====
-                            '1.Disk time string
-                            '2.Elapsed time
-                            '3.Resistance value
-                            '4.Temperature value
-                            '5.Test current level as a text (20mA, 2mA, 200uA, 20uA)
-                            If intR = c_intMaxPos Then
-                                g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & c_intMaxResistance.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_strTestCurrent(intG))
-                            Else
-                                dblR = intR / 1000 'convert milliohms to ohms
-                                g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & dblR.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_strTestCurrent(intG))
-                            End If
-                    Case Else ' error
-                        g_objFileLogging.WriteLine("Invalid PIC version: " & g_intPICversionIndex.ToString)
+                SyncLock g_objLogLock
+                    If g_blnLogDisk Then
+                        Select Case g_intPICversionIndex
+                            Case 0 'original version 1.2 single current
+                                ' c_intMaxPos marks a reading with no valid resistance, and the log
+                                ' gets c_intMaxResistance in its place. Each line holds the timestamp,
+                                ' elapsed ms, ohms and degrees, each followed by the chosen separator
+                                ' and a space.
+                                If intR = c_intMaxPos Then
+                                    g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & c_intMaxResistance.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString)
+                                Else
+                                    ' Temperature is logged as intT / 10, so 253 gives 25.3.
+                                    dblR = intR / 1000 'convert milliohms to ohms
+                                    g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & dblR.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString)
+                                End If
+                            Case 1 'current version 1.3 with 4 current levels
+                                '-- Column data =====
+                                '1.Disk time string
+                                '2.Elapsed time
+                                '3.Resistance value
+                                '4.Temperature value
+                                '5.Test current level as a text (20mA, 2mA, 200uA, 20uA)
+                                If intR = c_intMaxPos Then
+                                    g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & c_intMaxResistance.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_strTestCurrent(intG))
+                                Else
+                                    dblR = intR / 1000 'convert milliohms to ohms
+                                    g_objFileLogging.WriteLine(datTstamp.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_intElapsedTime.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & dblR.ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & (intT / 10).ToString & Chr(g_intLoggingSeperator(g_intLoggingSeperatorIndex)) & " " & g_strTestCurrent(intG))
+                                End If
+                        Case Else ' error
+                            g_objFileLogging.WriteLine("Invalid PIC version: " & g_intPICversionIndex.ToString)
 
-                    End Select
+                        End Select
 
-                End If
+                    End If
+                End SyncLock
             End If
 
             '========== UPDATE GRAPHS =============================================================
@@ -1128,13 +1134,15 @@ Public Class frmUI
         g_blnTimeStampRunning_set = False
 
         '--- Close Logging file ---
-        If g_objFileLogging IsNot Nothing Then
-            ' The writer is set to Nothing so the next START LOGGING creates a new file rather
-            ' than resuming this one.
-            g_objFileLogging.Close()
-            g_objFileLogging.Dispose()
-            g_objFileLogging = Nothing
-        End If
+        SyncLock g_objLogLock
+            If g_objFileLogging IsNot Nothing Then
+                ' The writer is set to Nothing so the next START LOGGING creates a new file rather
+                ' than resuming this one.
+                g_objFileLogging.Close()
+                g_objFileLogging.Dispose()
+                g_objFileLogging = Nothing
+            End If
+        End SyncLock
 
         btnStartLogging.Text = "START" & vbCrLf & "LOGGING"
         btnStartLogging.ForeColor = Color.Green
