@@ -196,7 +196,6 @@ Public Class frmUI
     End Sub
 
     Private Sub frmUI_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        Dim strRlayer As String = ""
 
         ' Set first so DataReceived does not restart the monitor thread, and a running one leaves
         ' its loop.
