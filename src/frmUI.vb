@@ -1023,7 +1023,7 @@ Public Class frmUI
         dblY = -Math.Log10(intR / (2000000 * 100))
         If dblY < 0 Then dblY = 0
         If dblY > 6 Then dblY = 6
-        Return CInt((CType(477, Double) * dblY) / 6)
+        Return CInt((c_Yspan * dblY) / 6)
     End Function
 
     ''' <summary>
@@ -1032,11 +1032,11 @@ Public Class frmUI
     ''' </summary>
     Public Function YlinT(ByVal intT As Integer) As Integer
         'linear Y position of the temperature
-        Dim dblY As Integer
+        Dim intY As Integer
 
-        dblY = (intT * 477) \ 4000
-        If dblY > c_Yspan Then dblY = c_Yspan
-        Return c_Yspan - dblY
+        intY = (intT * c_Yspan) \ 4000
+        If intY > c_Yspan Then intY = c_Yspan
+        Return c_Yspan - intY
     End Function
 
 #End Region
