@@ -784,62 +784,60 @@ Public Class frmUI
 
         Dim intFrac As Integer
         Dim intKiloOhms As Integer
-        Dim intMilliOhms As Integer
-        Dim intLSD As Integer
+        Dim intOhms As Integer
 
         intFrac = intR Mod c_Xspan
         intR \= c_Xspan
         intKiloOhms = intR \ c_Xspan
-        intMilliOhms = intR - (intKiloOhms * c_Xspan) 'get 3 digits
+        intOhms = intR - (intKiloOhms * c_Xspan) 'get 3 digits
 
         Select Case intKiloOhms
             Case 0 ' 1-1000 Ohms
                 Select Case intFrac
                     Case 0
-                        Return intMilliOhms.ToString + "R"
+                        Return intOhms.ToString + "R"
                     Case 1 To 9 'add 2 decimal places
-                        Return intMilliOhms.ToString + "R" + "00" + intFrac.ToString
+                        Return intOhms.ToString + "R" + "00" + intFrac.ToString
                     Case 10 To 99
                         If intFrac Mod 10 = 0 Then
-                            Return intMilliOhms.ToString + "R" + "0" + (intFrac \ 10).ToString
+                            Return intOhms.ToString + "R" + "0" + (intFrac \ 10).ToString
                         Else
-                            Return intMilliOhms.ToString + "R" + "0" + intFrac.ToString
+                            Return intOhms.ToString + "R" + "0" + intFrac.ToString
                         End If
                     Case 100 To 999
                         If intFrac Mod 100 = 0 Then
-                            Return intMilliOhms.ToString + "R" + (intFrac \ 100).ToString
+                            Return intOhms.ToString + "R" + (intFrac \ 100).ToString
                         ElseIf intFrac Mod 10 = 0 Then
-                            Return intMilliOhms.ToString + "R" + (intFrac \ 10).ToString
+                            Return intOhms.ToString + "R" + (intFrac \ 10).ToString
                         Else
-                            Return intMilliOhms.ToString + "R" + intFrac.ToString
+                            Return intOhms.ToString + "R" + intFrac.ToString
                         End If
                     Case Else
                         MsgBox("Function RtoStr" & vbCrLf & "Invalid intMilliOhms case = " + intFrac.ToString)
                         End
                 End Select
-            Case 1S To 999S
-                intLSD = intMilliOhms
-                Select Case intLSD
+            Case 1 To 999
+                Select Case intOhms
                     Case 0
                         Return intKiloOhms.ToString + "K"
                     Case 1 To 9 'add 2 decimal places
-                        Return intKiloOhms.ToString + "K" + "00" + intLSD.ToString
+                        Return intKiloOhms.ToString + "K" + "00" + intOhms.ToString
                     Case 10 To 99
-                        If intLSD Mod 10 = 0 Then
-                            Return intKiloOhms.ToString + "K" + "0" + (intLSD \ 10).ToString
+                        If intOhms Mod 10 = 0 Then
+                            Return intKiloOhms.ToString + "K" + "0" + (intOhms \ 10).ToString
                         Else
-                            Return intKiloOhms.ToString + "K" + "0" + intLSD.ToString
+                            Return intKiloOhms.ToString + "K" + "0" + intOhms.ToString
                         End If
                     Case 100 To 999
-                        If intLSD Mod 100 = 0 Then
-                            Return intKiloOhms.ToString + "K" + (intLSD \ 100).ToString
-                        ElseIf intLSD Mod 10 = 0 Then
-                            Return intKiloOhms.ToString + "K" + (intLSD \ 10).ToString
+                        If intOhms Mod 100 = 0 Then
+                            Return intKiloOhms.ToString + "K" + (intOhms \ 100).ToString
+                        ElseIf intOhms Mod 10 = 0 Then
+                            Return intKiloOhms.ToString + "K" + (intOhms \ 10).ToString
                         Else
-                            Return intKiloOhms.ToString + "K" + intLSD.ToString
+                            Return intKiloOhms.ToString + "K" + intOhms.ToString
                         End If
                     Case Else
-                        MsgBox("Function RtoStr" & vbCrLf & "Invalid int64UnitOhms case = " + intLSD.ToString)
+                        MsgBox("Function RtoStr" & vbCrLf & "Invalid int64UnitOhms case = " + intOhms.ToString)
                         End
                 End Select
 
