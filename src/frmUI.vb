@@ -848,9 +848,9 @@ Public Class frmUI
     End Function
 
     ''' <summary>
-    ''' Input is in 0.1-ohm units, and the tenths are dropped first. &amp;H3E8 is 1000 and
-    ''' &amp;HF4240 is 1,000,000. Example: 12,345,670 gives 1,234,567 ohms, shown as "1M234", and
-    ''' 1000 gives "100R". From 1,000,000,000 ohms on it returns "&gt;= 1 Gig".
+    ''' Input is in 0.1-ohm units, and the tenths are dropped first. Example: 12,345,670 gives
+    ''' 1,234,567 ohms, shown as "1M234", and 1000 gives "100R". From 1,000,000,000 ohms on it
+    ''' returns "&gt;= 1 Gig".
     ''' </summary>
     Public Function R64toStr(ByVal int64R As Int64) As String
         'The display should be accurate to 1% of the value
@@ -862,8 +862,8 @@ Public Class frmUI
 
         int64R \= 10
         'proceed to convert scaling
-        int64KiloOhms = int64R \ &H3E8
-        int64MegaOhms = int64R \ &HF4240
+        int64KiloOhms = int64R \ 1000
+        int64MegaOhms = int64R \ 1000000
         Select Case int64MegaOhms
             Case 0 't0 .999 megaohms
                 'break into 3 decimal places
@@ -871,7 +871,7 @@ Public Class frmUI
                     Case 0
                         Return int64R.ToString + "R"
                     Case 1 To 999
-                        intFrac = Convert.ToInt32(int64R Mod &H3E8)
+                        intFrac = Convert.ToInt32(int64R Mod 1000)
                         Select Case intFrac
                             Case 0
                                 Return int64KiloOhms.ToString + "K"
@@ -903,7 +903,7 @@ Public Class frmUI
             Case 1 To 999
                 ' The remainder below one megohm is cut to whole kilohms so it fits in an Integer
                 ' as three digits.
-                intFrac = Convert.ToInt32(int64R Mod &HF4240) \ &H3E8 'to fit into an integer
+                intFrac = Convert.ToInt32(int64R Mod 1000000) \ 1000 'to fit into an integer
                 Select Case intFrac
                     Case 0
                         Return int64MegaOhms.ToString + "M"
