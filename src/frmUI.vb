@@ -647,8 +647,8 @@ Public Class frmUI
         Dim intT10 As Integer
         Dim intT1 As Integer
 
-        Dim intHoursToTargetR As Integer
-        Dim int64HoursToTargetR64 As Int64
+        Dim intMsToTargetR As Integer
+        Dim int64MsToTargetR64 As Int64
 
         Dim intMs100 As Integer
         Dim intElapsedSeconds As Integer
@@ -729,25 +729,25 @@ Public Class frmUI
                 ' This is the number of further layers of size Rlayer needed to fall from Rnow to
                 ' the target, with each term truncated. Example: Rlayer 99,000, target 100 and
                 ' Rnow 990 give 990 - 100 = 890 layers.
-                int64HoursToTargetR64 = int64Rlayer64 \ g_int64Rtarget - int64Rlayer64 \ int64Rnow64
+                int64MsToTargetR64 = int64Rlayer64 \ g_int64Rtarget - int64Rlayer64 \ int64Rnow64
                 Try
                     ' Each layer took intBar samples, times the graph interval, and each sample
                     ' counts as 100 ms, giving milliseconds. With intBar 1 and interval 1, 890
                     ' layers give 89,000 ms. An Int64 overflow is caught as 0. Results over
                     ' 594,000,000 also become 0, so the conversion to Integer below fits.
-                    int64HoursToTargetR64 = int64HoursToTargetR64 * intBar * g_intNreloadGraph * 100 'operating gain for time
-                    If int64HoursToTargetR64 > 594000000 Then int64HoursToTargetR64 = 0 'out of range
+                    int64MsToTargetR64 = int64MsToTargetR64 * intBar * g_intNreloadGraph * 100 'operating gain for time
+                    If int64MsToTargetR64 > 594000000 Then int64MsToTargetR64 = 0 'out of range
                 Catch ex As Exception
-                    int64HoursToTargetR64 = 0
+                    int64MsToTargetR64 = 0
                 End Try
                 intBar = 1      ' re-init for next number
 
-                intHoursToTargetR = int64HoursToTargetR64
-                If intHoursToTargetR > 0 Then
+                intMsToTargetR = int64MsToTargetR64
+                If intMsToTargetR > 0 Then
                     ' The text is elapsed plus remaining time, meaning the elapsed reading at
                     ' which the target is expected. A zero result leaves the previous text in
                     ' place.
-                    intElapsedSeconds = (g_intElapsedTime + intHoursToTargetR) \ c_Xspan 'convert elapsed time in msec to sec
+                    intElapsedSeconds = (g_intElapsedTime + intMsToTargetR) \ c_Xspan 'convert elapsed time in msec to sec
                     intElapsedMinutes = intElapsedSeconds \ 60
                     intElapsedSeconds -= intElapsedMinutes * 60 'adjust remainder 0-59
 
